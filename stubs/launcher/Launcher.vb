@@ -1,0 +1,50 @@
+' Serial event stand-in. Mono's SerialPort keeps a DataReceived handler but never raises the event. This
+' launcher loads the built sample0008.exe, starts its own entry point, and meanwhile does what .NET
+' Framework's serial event thread does: for each open SerialPort of the program's open forms, whenever
+' bytes are waiting, it raises DataReceived (through SerialPort's internal OnDataReceived) on its own
+' thread.
+' Usage: mono SerialEvents.exe PATH-TO-sample0008.exe
+Module Launcher
+
+    Private ReadOnly RaiseDataReceived As MethodInfo = GetType(SerialPort).GetMethod("OnDataReceived",
+        BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {GetType(SerialDataReceivedEventArgs)}, Nothing)
+
+    <STAThread>
+    Sub Main(args As String())
+        Dim program = Assembly.LoadFrom(args(0))
+        Dim watcher As New Threading.Thread(AddressOf RaiseWhileBytesWait) With {.IsBackground = True}
+        watcher.Start()
+        program.EntryPoint.Invoke(Nothing, {args.Skip(1).ToArray()})
+    End Sub
+
+    Private Sub RaiseWhileBytesWait()
+        Dim chars = Activator.CreateInstance(GetType(SerialDataReceivedEventArgs),
+            BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {SerialData.Chars}, Nothing)
+        Do
+            Threading.Thread.Sleep(20)
+            For Each port In OpenFormsPorts()
+                Try
+                    If port.IsOpen AndAlso port.BytesToRead > 0 Then RaiseDataReceived.Invoke(port, {chars})
+                Catch ex As Exception
+                    ' The port was closed meanwhile; the next round looks again.
+                End Try
+            Next
+        Loop
+    End Sub
+
+    Private Function OpenFormsPorts() As List(Of SerialPort)
+        Dim ports As New List(Of SerialPort)
+        Try
+            For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
+                For Each field In form.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
+                    If field.FieldType Is GetType(SerialPort) AndAlso field.GetValue(form) IsNot Nothing Then
+                        ports.Add(CType(field.GetValue(form), SerialPort))
+                    End If
+                Next
+            Next
+        Catch ex As InvalidOperationException
+            ' A form opened or closed while the list was read; the next round reads it again.
+        End Try
+        Return ports
+    End Function
+End Module

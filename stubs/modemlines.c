@@ -1,0 +1,28 @@
+/* Modem-line stand-in, preloaded (LD_PRELOAD) into the program's Mono process. Mono's SerialPort.Open
+   sets DTR and RTS through TIOCMGET/TIOCMSET, which a pseudo-terminal refuses with ENOTTY; here those
+   four requests succeed on such a device (no lines are raised, TIOCMGET reads none). Every other call
+   goes to the real ioctl unchanged. */
+#define _GNU_SOURCE
+#include <dlfcn.h>
+#include <errno.h>
+#include <stdarg.h>
+#include <sys/ioctl.h>
+
+int ioctl(int fd, unsigned long request, ...)
+{
+    static int (*real_ioctl)(int, unsigned long, ...);
+    va_list args;
+    va_start(args, request);
+    void *arg = va_arg(args, void *);
+    va_end(args);
+    if (!real_ioctl)
+        real_ioctl = (int (*)(int, unsigned long, ...))dlsym(RTLD_NEXT, "ioctl");
+    int result = real_ioctl(fd, request, arg);
+    if (result == -1 && errno == ENOTTY &&
+        (request == TIOCMGET || request == TIOCMSET || request == TIOCMBIS || request == TIOCMBIC)) {
+        if (request == TIOCMGET)
+            *(int *)arg = 0;
+        return 0;
+    }
+    return result;
+}
