@@ -17,11 +17,7 @@ Public Class SerialTests
     Public Sub New()
         RemoveLinks()
         ptyPair = Process.Start("socat", "pty,raw,echo=0,link=/dev/ttyUSB0 pty,raw,echo=0,link=" & FarEnd)
-        Dim deadline = Now.AddSeconds(5)
-        Do Until IO.File.Exists("/dev/ttyUSB0") AndAlso IO.File.Exists(FarEnd)
-            Assert.True(Now < deadline, "socat made no pty pair")
-            Threading.Thread.Sleep(20)
-        Loop
+        WaitUntil(Function() IO.File.Exists("/dev/ttyUSB0") AndAlso IO.File.Exists(FarEnd), "socat made no pty pair")
         sensor = New SerialPort(FarEnd)
         sensor.Open()
         form = Form1Tests.ShowForm1()
@@ -41,13 +37,19 @@ Public Class SerialTests
         IO.File.Delete(FarEnd)
     End Sub
 
-    ''' <summary>Reads what the program has written so far, waiting for the first byte.</summary>
-    Private Function SensorReads() As String
+    ''' <summary>Waits, handling the form's messages meanwhile, until done is true or 3 seconds have passed.</summary>
+    Private Shared Sub WaitUntil(done As Func(Of Boolean), what As String)
         Dim deadline = Now.AddSeconds(3)
-        Do Until sensor.BytesToRead > 0
-            Assert.True(Now < deadline, "nothing was written")
+        Do Until done()
+            Assert.True(Now < deadline, what)
+            Application.DoEvents()
             Threading.Thread.Sleep(10)
         Loop
+    End Sub
+
+    ''' <summary>Reads what the program has written so far, waiting for the first byte.</summary>
+    Private Function SensorReads() As String
+        WaitUntil(Function() sensor.BytesToRead > 0, "nothing was written")
         Threading.Thread.Sleep(100)
         Return sensor.ReadExisting()
     End Function
@@ -58,19 +60,9 @@ Public Class SerialTests
     ''' </summary>
     Private Sub SensorReplies(reply As String)
         sensor.Write(reply)
-        Dim deadline = Now.AddSeconds(3)
-        Do Until form.SerialPort1.BytesToRead = reply.Length
-            Assert.True(Now < deadline, "the reply did not arrive")
-            Threading.Thread.Sleep(10)
-        Loop
-        Dim onDataReceived = GetType(SerialPort).GetMethod("OnDataReceived", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance,
-            Nothing, {GetType(SerialDataReceivedEventArgs)}, Nothing)
-        Dim chars = Activator.CreateInstance(GetType(SerialDataReceivedEventArgs), Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance,
-            Nothing, {SerialData.Chars}, Nothing)
-        Dim raised = Task.Run(Sub() onDataReceived.Invoke(form.SerialPort1, {chars}))
-        Do Until raised.IsCompleted
-            Application.DoEvents()
-        Loop
+        WaitUntil(Function() form.SerialPort1.BytesToRead = reply.Length, "the reply did not arrive")
+        Dim raised = Task.Run(Sub() SerialEvents.Launcher.RaiseDataReceived(form.SerialPort1))
+        WaitUntil(Function() raised.IsCompleted, "DataReceived was not handled")
         raised.Wait()
     End Sub
 
@@ -111,12 +103,8 @@ Public Class SerialTests
         form.Button3.PerformClick()
         Assert.Equal("1", SensorReads())
         form.Button1.PerformClick()
-        Dim deadline = Now.AddSeconds(3)
-        Do Until sensor.BytesToRead > 0 OrElse Now > deadline
-            Application.DoEvents()
-        Loop
-        form.Button2.PerformClick()
         Assert.Matches("^1+$", SensorReads())
+        form.Button2.PerformClick()
     End Sub
 
     <Fact>

@@ -4,10 +4,12 @@
 ' bytes are waiting, it raises DataReceived (through SerialPort's internal OnDataReceived) on its own
 ' thread.
 ' Usage: mono SerialEvents.exe PATH-TO-sample0008.exe
-Module Launcher
+Public Module Launcher
 
-    Private ReadOnly RaiseDataReceived As MethodInfo = GetType(SerialPort).GetMethod("OnDataReceived",
+    Private ReadOnly OnDataReceived As MethodInfo = GetType(SerialPort).GetMethod("OnDataReceived",
         BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {GetType(SerialDataReceivedEventArgs)}, Nothing)
+    Private ReadOnly CharsArrived As Object = Activator.CreateInstance(GetType(SerialDataReceivedEventArgs),
+        BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {SerialData.Chars}, Nothing)
 
     <STAThread>
     Sub Main(args As String())
@@ -17,14 +19,17 @@ Module Launcher
         program.EntryPoint.Invoke(Nothing, {args.Skip(1).ToArray()})
     End Sub
 
+    ''' <summary>Raises the port's DataReceived on the calling thread, as on the arrival of characters.</summary>
+    Public Sub RaiseDataReceived(port As SerialPort)
+        OnDataReceived.Invoke(port, {CharsArrived})
+    End Sub
+
     Private Sub RaiseWhileBytesWait()
-        Dim chars = Activator.CreateInstance(GetType(SerialDataReceivedEventArgs),
-            BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {SerialData.Chars}, Nothing)
         Do
             Threading.Thread.Sleep(20)
             For Each port In OpenFormsPorts()
                 Try
-                    If port.IsOpen AndAlso port.BytesToRead > 0 Then RaiseDataReceived.Invoke(port, {chars})
+                    If port.IsOpen AndAlso port.BytesToRead > 0 Then RaiseDataReceived(port)
                 Catch ex As Exception
                     ' The port was closed meanwhile; the next round looks again.
                 End Try
