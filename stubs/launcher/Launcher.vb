@@ -42,9 +42,8 @@ Public Module Launcher
         Try
             For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
                 For Each field In form.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
-                    If field.FieldType Is GetType(SerialPort) AndAlso field.GetValue(form) IsNot Nothing Then
-                        ports.Add(CType(field.GetValue(form), SerialPort))
-                    End If
+                    Dim port = If(field.FieldType Is GetType(SerialPort), CType(field.GetValue(form), SerialPort), Nothing)
+                    If port IsNot Nothing Then ports.Add(port)
                 Next
             Next
         Catch ex As InvalidOperationException
