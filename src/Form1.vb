@@ -186,6 +186,12 @@ Public Class Form1
             Exit Sub
         End If
 
+        'ポートが無い場合は知らせて終わります
+        If cmbPortName.SelectedItem Is Nothing Then
+            MsgBox("シリアルポートがありません")
+            Exit Sub
+        End If
+
         'ポート名を取得します
         SerialPort1.PortName = cmbPortName.SelectedItem.ToString
 
@@ -244,8 +250,8 @@ Public Class Form1
             Try
                 Dim s As String = SerialPort1.ReadExisting
 
-                'RcvDataToTextBoxを直接呼ばずにInvokeを介して呼ぶ
-                Me.Invoke(New Delegate_RcvDataToTextBox(AddressOf RcvDataToTextBox), New Object() {s})
+                'RcvDataToTextBoxを直接呼ばずにBeginInvokeを介して呼ぶ(UIスレッドを待たない)
+                Me.BeginInvoke(New Delegate_RcvDataToTextBox(AddressOf RcvDataToTextBox), New Object() {s})
             Catch ex As Exception
                 MsgBox(ex.Message)
             End Try
@@ -253,9 +259,9 @@ Public Class Form1
     End Sub
     Dim Buffer As String
     ''' <summary>
-    ''' Chunks build up in Buffer until one contains "E". Then every "S" and "E" is removed, and the
-    ''' rest, in the form angle,distance, is drawn as one reading. Buffer starts as Nothing, which
-    ''' concatenates as an empty string.
+    ''' Chunks build up in Buffer. Each reading up to an "E" is taken out of Buffer, its "S" removed,
+    ''' and the rest, in the form angle,distance, is drawn; what follows the last "E" waits for the
+    ''' next chunk. Buffer starts as Nothing, which concatenates as an empty string.
     ''' </summary>
     Private Sub RcvDataToTextBox(ByVal data As String)
         Dim edata As String = ""
@@ -263,13 +269,13 @@ Public Class Form1
         If IsNothing(data) = False Then
             RcvTextBox.AppendText(data)
             Buffer = Buffer & data
-            If Buffer.IndexOf("E") <> -1 Then
+            Do While Buffer.IndexOf("E") <> -1
 
-                edata = Buffer.Replace("E", "")
+                edata = Buffer.Substring(0, Buffer.IndexOf("E"))
+                Buffer = Buffer.Substring(Buffer.IndexOf("E") + 1)
                 edata = edata.Replace("S", "")
                 byouga(edata)
-                Buffer = ""
-            End If
+            Loop
         End If
     End Sub
 

@@ -55,15 +55,16 @@ Public Class SerialTests
     End Function
 
     ''' <summary>
-    ''' Sends a reply from the sensor and, once it has arrived, raises DataReceived on another thread,
-    ''' as the serial event stand-in does, while the form's thread handles the Invoke.
+    ''' Sends a reply from the sensor and, once it has arrived, raises DataReceived on another thread, as
+    ''' the serial event stand-in does. The raise must not wait for the form's thread, which may be busy
+    ''' closing the port; the form's thread then handles the reading.
     ''' </summary>
     Private Sub SensorReplies(reply As String)
         sensor.Write(reply)
         WaitUntil(Function() form.SerialPort1.BytesToRead = reply.Length, "the reply did not arrive")
         Dim raised = Task.Run(Sub() SerialEvents.Launcher.RaiseDataReceived(form.SerialPort1))
-        WaitUntil(Function() raised.IsCompleted, "DataReceived was not handled")
-        raised.Wait()
+        Assert.True(raised.Wait(3000), "DataReceived waited for the form's thread")
+        Application.DoEvents()
     End Sub
 
     Private Sub Connect()
@@ -81,6 +82,22 @@ Public Class SerialTests
         Assert.Equal(19200, form.SerialPort1.BaudRate)
         Assert.Equal(Handshake.XOnXOff, form.SerialPort1.Handshake)
         form.ConnectButton.PerformClick()
+        Assert.False(form.SerialPort1.IsOpen)
+        Assert.Equal("接続", form.ConnectButton.Text)
+
+        ' With no serial port in the list, the press tells so and leaves the port closed.
+        form.cmbPortName.Items.Clear()
+        Dim dialogs = 0
+        Using closer As New Timer With {.Interval = 100, .Enabled = True}
+            AddHandler closer.Tick, Sub()
+                                        For Each dialog In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToList()
+                                            dialog.Close()
+                                            dialogs += 1
+                                        Next
+                                    End Sub
+            form.ConnectButton.PerformClick()
+        End Using
+        Assert.Equal(1, dialogs)
         Assert.False(form.SerialPort1.IsOpen)
         Assert.Equal("接続", form.ConnectButton.Text)
     End Sub
@@ -108,7 +125,7 @@ Public Class SerialTests
     End Sub
 
     <Fact>
-    Public Sub AReadingInTwoPiecesShowsAndIsDrawnOnceTheEIsIn()
+    Public Sub EachReadingShowsAndIsDrawnOnceItsEIsIn()
         form.CheckBox1.Checked = False
         Connect()
         SensorReplies("S60,")
@@ -117,6 +134,15 @@ Public Class SerialTests
         SensorReplies("100E")
         Assert.Equal("S60,100E", form.RcvTextBox.Text)
         Assert.Equal(60, Form1Tests.PrivateField(form, "kakudoold"))
+        ' The start of the next reading after an E waits for its end.
+        SensorReplies("S90,150ES120,")
+        Assert.Equal(90, Form1Tests.PrivateField(form, "kakudoold"))
+        SensorReplies("80E")
+        Assert.Equal(120, Form1Tests.PrivateField(form, "kakudoold"))
+        ' A malformed reading is dropped, and the next one is drawn.
+        SensorReplies("SabcE")
+        SensorReplies("S30,50E")
+        Assert.Equal(30, Form1Tests.PrivateField(form, "kakudoold"))
     End Sub
 
     <Fact>
