@@ -345,12 +345,16 @@ Public Class Form1
 
         ' Drawing done through CreateGraphics is not kept, so any repaint of the control erases
         ' the plotted points.
-        PictureBox1.CreateGraphics.DrawEllipse(Pens.Black, a, b, 1, 1)
+        Using g = PictureBox1.CreateGraphics
+            g.DrawEllipse(Pens.Black, a, b, 1, 1)
+        End Using
 
         ' Form1's BackColor is the default SystemColors.Control, which is also Form2's
         ' TransparencyKey. Clearing to that colour erases the previous sweep line and lets the
         ' chart show through.
-        Form2.PictureBox1.CreateGraphics.Clear(SystemColors.Control)
+        Using g = Form2.PictureBox1.CreateGraphics
+            g.Clear(SystemColors.Control)
+        End Using
 
         If kakudo < 90 Then
             ' The sweep line always runs max (500 px) from the centre, whatever the distance.
@@ -361,7 +365,9 @@ Public Class Form1
             b = 300 - max * Math.Sin(Math.PI - r)
         End If
 
-        Form2.PictureBox1.CreateGraphics.DrawLine(Pens.Blue, 300, 300, a, b)
+        Using g = Form2.PictureBox1.CreateGraphics
+            g.DrawLine(Pens.Blue, 300, 300, a, b)
+        End Using
 
         ' Kept so the next reading can tell that a sweep has just ended.
         kakudoold = kakudo
@@ -377,7 +383,7 @@ Public Class Form1
         Timer1.Enabled = False
 
     End Sub
-    Dim bairitu As Double
+    Dim bairitu As Double = 3
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         '接続されている場合のみデータを送信します
         If SerialPort1.IsOpen = True Then
