@@ -3,7 +3,7 @@ Public Class Form1
     ''' <summary>
     ''' Pairs a display name with a baud rate for cmbBaudRate.
     ''' </summary>
-    Private Class BuadRateItem
+    Private Class BaudRateItem
         Private m_name As String
         Private m_value As Integer
 
@@ -94,20 +94,20 @@ Public Class Form1
         '通信速度をcmbBaudRateに設定します
         cmbBaudRate.Items.Clear()
         ' The SelectedIndex defaults below depend on the order these items are added in.
-        Dim CBRtmp As BuadRateItem
-        CBRtmp = New BuadRateItem
+        Dim CBRtmp As BaudRateItem
+        CBRtmp = New BaudRateItem
         CBRtmp.NAME = "4800bps"
         CBRtmp.BAUDRATE = 4800
         cmbBaudRate.Items.Add(CBRtmp)
-        CBRtmp = New BuadRateItem
+        CBRtmp = New BaudRateItem
         CBRtmp.NAME = "9600bps"
         CBRtmp.BAUDRATE = 9600
         cmbBaudRate.Items.Add(CBRtmp)
-        CBRtmp = New BuadRateItem
+        CBRtmp = New BaudRateItem
         CBRtmp.NAME = "19200bps"
         CBRtmp.BAUDRATE = 19200
         cmbBaudRate.Items.Add(CBRtmp)
-        CBRtmp = New BuadRateItem
+        CBRtmp = New BaudRateItem
         CBRtmp.NAME = "115200bps"
         CBRtmp.BAUDRATE = 115200
         cmbBaudRate.Items.Add(CBRtmp)
@@ -196,8 +196,8 @@ Public Class Form1
         SerialPort1.PortName = cmbPortName.SelectedItem.ToString
 
         'ボーレートを取得します
-        Dim CBRtmp As BuadRateItem
-        CBRtmp = CType(cmbBaudRate.SelectedItem, BuadRateItem)
+        Dim CBRtmp As BaudRateItem
+        CBRtmp = CType(cmbBaudRate.SelectedItem, BaudRateItem)
         SerialPort1.BaudRate = CBRtmp.BAUDRATE
 
         'データビットは8
