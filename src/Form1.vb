@@ -246,7 +246,7 @@ Public Class Form1
 
     Private Sub SerialPort1_DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
         If SerialPort1.IsOpen = True Then
-            '受信バッファにあるデータを全て取り出す(ReadExisitingメソッド)
+            '受信バッファにあるデータを全て取り出す(ReadExistingメソッド)
             Try
                 Dim s As String = SerialPort1.ReadExisting
 
